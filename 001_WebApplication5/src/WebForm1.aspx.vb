@@ -7,7 +7,7 @@ Partial Public Class WebForm1
 
 
     Dim con As New SqlCeConnection _
-    ("Data Source='c:\users\devuser\documents\visual studio 2010\Projects\WebApplication5\WebApplication5\App_Data\MyData.sdf'")
+    ("Data Source='|DataDirectory|MyData.sdf'")
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
     End Sub
