@@ -147,12 +147,13 @@ Namespace System.Data.Objects
 
         Public Function GetEnumerator() As IEnumerator(Of TEntity) Implements IEnumerable(Of TEntity).GetEnumerator
             Dim rows As New List(Of TEntity)
+            Dim props = ObjectContext.ScalarProperties(GetType(TEntity))
             con.Open()
             Try
                 Using reader = New SqlCeCommand("SELECT * FROM [" & name & "]", con).ExecuteReader()
                     While reader.Read()
                         Dim entity As New TEntity()
-                        For Each p In ObjectContext.ScalarProperties(GetType(TEntity))
+                        For Each p In props
                             Dim value = reader(p.Name)
                             If value IsNot DBNull.Value Then
                                 p.SetValue(entity, Convert.ChangeType(value, If(Nullable.GetUnderlyingType(p.PropertyType), p.PropertyType), CultureInfo.InvariantCulture))
