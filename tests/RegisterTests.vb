@@ -1,6 +1,7 @@
 Imports System.Data.SqlServerCe
 Imports System.Net
 Imports System.Net.Http
+Imports System.Security.Cryptography
 Imports System.Text.RegularExpressions
 Imports Xunit
 
@@ -38,7 +39,8 @@ Public Class RegisterTests
         Dim response = Register(nick, "secret", "secret")
         Assert.Equal(HttpStatusCode.Redirect, response.StatusCode)
         Assert.EndsWith("/login.aspx", response.Headers.Location.ToString())
-        Assert.Equal("secret", StoredPass(nick))
+        Dim stored = CStr(StoredPass(nick)).Split(":"c)
+        Assert.Equal(Convert.ToBase64String(New Rfc2898DeriveBytes("secret", Convert.FromBase64String(stored(0)), 10000, HashAlgorithmName.SHA256).GetBytes(32)), stored(1))
     End Sub
 
     <Fact>

@@ -16,10 +16,15 @@ Partial Public Class WebForm1
         If WebTextEditor2.Text = WebTextEditor3.Text Then
             Dim com As New SqlCeCommand("Insert Into Users (User_Nick, User_Pass) values (@nick, @pass)", con)
             com.Parameters.AddWithValue("@nick", WebTextEditor1.Text)
-            com.Parameters.AddWithValue("@pass", WebTextEditor2.Text)
+            Dim salt(15) As Byte
+            RandomNumberGenerator.Create().GetBytes(salt)
+            com.Parameters.AddWithValue("@pass", Convert.ToBase64String(salt) & ":" & Convert.ToBase64String(New Rfc2898DeriveBytes(WebTextEditor2.Text, salt, 10000, HashAlgorithmName.SHA256).GetBytes(32)))
             con.Open()
-            com.ExecuteNonQuery()
-            con.Close()
+            Try
+                com.ExecuteNonQuery()
+            Finally
+                con.Close()
+            End Try
             Label1.Text = "New Account Created"
             Label1.Visible = True
             Response.Redirect("login.aspx")
