@@ -3,7 +3,7 @@
 set -e
 cd "$(dirname "$0")"
 PORT=${PORT:-8080} FCGI_PORT=${FCGI_PORT:-9000}
-site=$PWD/001_WebApplication5/src run=$PWD/.run
+site=$PWD/WebApplication5 run=$PWD/.run
 dotnet build -nologo -v q "$site"
 [ -f "$site/App_Data/MyData.sdf" ] || sqlite3 "$site/App_Data/MyData.sdf" < "$site/App_Data/MyData.sql"
 mkdir -p "$run"

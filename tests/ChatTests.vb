@@ -12,7 +12,7 @@ Public Class ChatTests
         AppDomain.CurrentDomain.SetData("DataDirectory", dir)
         Using con As New SqlCeConnection("Data Source=" & IO.Path.Combine(dir, "MyData.sdf"))
             con.Open()
-            Call New SqlCeCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../001_WebApplication5/src/App_Data/MyData.sql")), con).ExecuteNonQuery()
+            Call New SqlCeCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../WebApplication5/App_Data/MyData.sql")), con).ExecuteNonQuery()
         End Using
 
         Dim time As Date? = New Date(2026, 12, 16, 9, 30, 15)

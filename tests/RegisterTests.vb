@@ -25,7 +25,7 @@ Public Class RegisterTests
     End Function
 
     Private Shared Function StoredPass(ByVal nick As String) As Object
-        Using con As New SqlCeConnection("Data Source=" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../001_WebApplication5/src/App_Data/MyData.sdf"))
+        Using con As New SqlCeConnection("Data Source=" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../WebApplication5/App_Data/MyData.sdf"))
             Dim com As New SqlCeCommand("SELECT User_Pass FROM Users WHERE User_Nick = @nick", con)
             com.Parameters.AddWithValue("@nick", nick)
             con.Open()
